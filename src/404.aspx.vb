@@ -250,13 +250,13 @@ Public Class _404_aspx
             strsql = "select * from newfenlei where numb like '" & Replace(tflag, "'", "''") & "%' and len(numb)=" & (Len(tflag) + 2) & "  order by numb asc"
         Else
             strsql = "select * from newfenlei where numb like '" & Replace(tflag, "'", "''") & "%' and len(numb)=2  order by numb asc"
-            comm = New OleDbCommand(strsql, conn)
-            rs = comm.ExecuteReader
-            While rs.Read
-                values = values & "<a href=""" & strbaseurl & strcity & rs("numb") & "/"">" & rs("tname") & "</a>&nbsp;&nbsp;&nbsp;&nbsp;"
-            End While
-            rs.Close()
         End If
+        comm = New OleDbCommand(strsql, conn)
+        rs = comm.ExecuteReader
+        While rs.Read
+            values = values & "<a href=""" & strbaseurl & strcity & rs("numb") & "/"">" & rs("tname") & "</a>&nbsp;&nbsp;&nbsp;&nbsp;"
+        End While
+        rs.Close()
         Dim searchstring As String
         searchstring = "select top " & topn & " * from dt_site_file where 1=1 "
         choose = ""
@@ -564,7 +564,7 @@ Public Class _404_aspx
         Select Case (Request.ServerVariables("SERVER_NAME"))
 
             Case "localhost"
-                strOld = "http://localhost/"
+                strOld = "http://localhost:80/"
                 strbaseurl = "http://localhost/"
                 remoteurl = "http://localhost/value/"
                 remoteurl1 = "http://localhost/value/"

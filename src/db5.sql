@@ -1,0 +1,35 @@
+-- The page's database: regions (dt_city) and industries (newfenlei). stubs/start builds db5.mdb from it.
+create table dt_city (s_pk_id integer primary key, s_file_name text, s_url text);
+insert into dt_city values (1, '湖北省', 'hubei/');
+insert into dt_city values (2, '武汉市', 'hubei/wuhan/');
+insert into dt_city values (3, '武昌区', 'hubei/wuhan/wuchang/');
+insert into dt_city values (4, '汉阳区', 'hubei/wuhan/hanyang/');
+insert into dt_city values (5, '宜昌市', 'hubei/yichang/');
+insert into dt_city values (6, '西陵区', 'hubei/yichang/xiling/');
+insert into dt_city values (7, '湖南省', 'hunan/');
+insert into dt_city values (8, '长沙市', 'hunan/changsha/');
+insert into dt_city values (9, '岳麓区', 'hunan/changsha/yuelu/');
+
+create table newfenlei (numb text primary key, tname text);
+insert into newfenlei values ('10', '农、林、牧、渔业');
+insert into newfenlei values ('11', '采矿业');
+insert into newfenlei values ('12', '制造业');
+insert into newfenlei values ('13', '电力、燃气及水的生产和供应业');
+insert into newfenlei values ('14', '建筑业');
+insert into newfenlei values ('15', '交通运输、仓储和邮政业');
+insert into newfenlei values ('16', '信息传输、计算机服务和软件业');
+insert into newfenlei values ('17', '批发和零售业');
+insert into newfenlei values ('18', '住宿和餐饮业');
+insert into newfenlei values ('19', '金融业');
+insert into newfenlei values ('20', '房地产业');
+insert into newfenlei values ('21', '租赁和商务服务业');
+insert into newfenlei values ('22', '科学研究、技术服务和地质勘查业');
+insert into newfenlei values ('23', '水利、环境和公共设施管理业');
+insert into newfenlei values ('24', '居民服务和其他服务业');
+insert into newfenlei values ('25', '教育');
+insert into newfenlei values ('26', '卫生、社会保障和社会福利业');
+insert into newfenlei values ('27', '文化、体育和娱乐业');
+insert into newfenlei values ('28', '公共管理和社会组织');
+insert into newfenlei values ('29', '国际组织');
+insert into newfenlei values ('1001', '农业');
+insert into newfenlei values ('1002', '林业');
