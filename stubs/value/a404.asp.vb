@@ -1,37 +1,27 @@
 ' Stand-in for the data service's a404.asp (a classic ASP page of another program): runs the page's
 ' listing SQL q and its "min(s_pk_id) as tot" SQL b as given, and answers one page of company links,
-' newest first, with the paging links back to the listing /addurl, in GB2312.
+' newest first, with the paging links back to the listing /addurl.
 Public Class A404Handler
-    Implements IHttpHandler
+    Inherits DataServiceHandler
 
-    Public ReadOnly Property IsReusable() As Boolean Implements IHttpHandler.IsReusable
-        Get
-            Return False
-        End Get
-    End Property
-
-    Public Sub ProcessRequest(ByVal context As HttpContext) Implements IHttpHandler.ProcessRequest
-        context.Response.ContentEncoding = System.Text.Encoding.GetEncoding("GB2312")
+    Protected Overrides Sub Answer(ByVal context As HttpContext, ByVal conn As OleDbConnection)
         Dim request As HttpRequest = context.Request
+        Dim carriedId As Boolean = request("id") <> ""
         Dim companies As New SortedList(Of Long, String)
-        Dim tot As Long
-        Dim conn As New OleDbConnection("Data Source=" & context.Server.MapPath("site.mdb"))
-        conn.Open()
         Dim rs As OleDbDataReader = New OleDbCommand(request("q"), conn).ExecuteReader()
         While rs.Read()
             companies.Add(rs("s_pk_id"), rs("t_name") & "")
         End While
         rs.Close()
-        rs = New OleDbCommand(request("b"), conn).ExecuteReader()
-        If rs.Read() AndAlso Not IsDBNull(rs("tot")) Then tot = rs("tot")
-        rs.Close()
-        conn.Close()
-
-        Dim carriedId As Boolean = request("id") <> ""
         If companies.Count = 0 Then
             If carriedId Then context.Response.Write("baseurl")
             Return
         End If
+        rs = New OleDbCommand(request("b"), conn).ExecuteReader()
+        rs.Read()
+        Dim tot As Long = rs("tot")
+        rs.Close()
+
         For i As Integer = companies.Count - 1 To 0 Step -1
             context.Response.Write("<a href=/" & companies.Keys(i) & ".html>" & companies.Values(i) & "</a><br>")
         Next

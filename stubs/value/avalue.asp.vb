@@ -1,18 +1,9 @@
 ' Stand-in for the data service's avalue.asp (a classic ASP page of another program): answers the
-' company whose s_pk_id is id, its fields joined by <!-!-0>, or nothing for an unknown id, in GB2312.
+' company whose s_pk_id is id, its fields joined by <!-!-0>, or nothing for an unknown id.
 Public Class AValueHandler
-    Implements IHttpHandler
+    Inherits DataServiceHandler
 
-    Public ReadOnly Property IsReusable() As Boolean Implements IHttpHandler.IsReusable
-        Get
-            Return False
-        End Get
-    End Property
-
-    Public Sub ProcessRequest(ByVal context As HttpContext) Implements IHttpHandler.ProcessRequest
-        context.Response.ContentEncoding = System.Text.Encoding.GetEncoding("GB2312")
-        Dim conn As New OleDbConnection("Data Source=" & context.Server.MapPath("site.mdb"))
-        conn.Open()
+    Protected Overrides Sub Answer(ByVal context As HttpContext, ByVal conn As OleDbConnection)
         Dim comm As New OleDbCommand("select * from dt_site_file where s_pk_id = @id", conn)
         comm.Parameters.AddWithValue("@id", context.Request("id"))
         Dim rs As OleDbDataReader = comm.ExecuteReader()
@@ -31,6 +22,5 @@ Public Class AValueHandler
             context.Response.Write(String.Join("<!-!-0>", fields))
         End If
         rs.Close()
-        conn.Close()
     End Sub
 End Class
