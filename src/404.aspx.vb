@@ -107,6 +107,7 @@ Public Class _404_aspx
                 End If
                 t = t + 1
             End While
+            rs.Close()
         End If
         strbutton = getnavbar(strctiypin, 1)
         farr = Split(strbutton, "<-->")
@@ -296,6 +297,7 @@ Public Class _404_aspx
                 Response.End()
             End If
         Catch ex As Exception
+            If TypeOf ex Is System.Net.WebException Then Response.Status = "503 Service Unavailable"
             strwt = ""
         End Try
 
@@ -350,7 +352,7 @@ Public Class _404_aspx
                     End If
                     rs.close()
                     If c3 <> "" Then
-                        strsql = "select * from dt_city where s_file_name='" & Replace(c3, "'", "''") & "' and s_url like '" & Replace(remoteurl1, "'", "''") & "%'"
+                        strsql = "select * from dt_city where s_file_name='" & Replace(c3, "'", "''") & "' and s_url like '" & Replace(remoteurl2, "'", "''") & "%'"
                         comm = New OleDbCommand(strsql, conn)
                         rs = comm.ExecuteReader
                         If rs.read Then
@@ -573,10 +575,10 @@ Public Class _404_aspx
             Case Else
                 strname1 = Request.ServerVariables("SERVER_NAME")
                 strname0 = Replace(strname1, "www.", "")
-                remoteurl = "http://" & strname1 & "/db/"
-                remoteurl1 = "http://" & strname1 & "/db/"
-                remoteurl2 = "http://" & strname1 & "/db/"
-                remoteurl3 = "http://" & strname1 & "/db/"
+                remoteurl = "http://localhost/db/"
+                remoteurl1 = "http://localhost/db/"
+                remoteurl2 = "http://localhost/db/"
+                remoteurl3 = "http://localhost/db/"
                 strOld = "http://" & strname1 & ":80/"
                 strbaseurl = "http://" & strname1 & "/"
 
@@ -606,6 +608,7 @@ Public Class _404_aspx
                 param0 = Replace(straddurl, ".html", "")
                 tid = ""
                 getcon()
+                Try
 
                 legitimate = "0"
                 If (IsNumeric(param0) And (Right(straddurl, 5) = ".html")) Then
@@ -682,7 +685,9 @@ Public Class _404_aspx
                     End If
                 End If
 
+                Finally
                 conn.Close()
+                End Try
             Case Else
                 Response.Status = "404 Not Found"
                 Response.End()
@@ -892,9 +897,9 @@ Public Class _404_aspx
         writer.Write(".oth-label-ft{margin-left:5px;padding-left:3px;}" & vbCrLf)
         writer.Write("</STYLE>" & vbCrLf & "</HEAD>" & vbCrLf & "<BODY>" & vbCrLf)
         If tid = "" Then
-            writer.Write(vbCrLf & "<DIV id=header><DIV id=pagebody><H1><A href=/")
-            writer.Write(nowurl)
-            writer.Write("><font color=red>")
+            writer.Write(vbCrLf & "<DIV id=header><DIV id=pagebody><H1><A href=""/")
+            writer.Write(Server.HtmlEncode(nowurl))
+            writer.Write("""><font color=red>")
             writer.Write(navbar1)
             writer.Write("</font></A></H1></DIV></DIV><DIV id=pagebody>")
             writer.Write("优库黄页网-涵盖2800万的免费企业信息服务的黄页网站，不断收集企业黄页信息，是全球最大的中文企业名录信息服务网,内聚业务员培训交流平台<DIV id=bodymain>")
@@ -903,9 +908,9 @@ Public Class _404_aspx
             writer.Write(other1)
             writer.Write("<SCRIPT src=""http://cbjs.baidu.com/js/m.js""></SCRIPT><!-- ad ctr 960*2 --><SCRIPT>BAIDU_CLB_SLOT_ID = ""YOUR_BAIDU_SLOT_ID"";</SCRIPT><SCRIPT src=""http://cbjs.baidu.com/js/o.js""></SCRIPT>" & vbCrLf)
         Else
-            writer.Write("<DIV id=header><H1><A href=/")
-            writer.Write(nowurl)
-            writer.Write("><font color=red>")
+            writer.Write("<DIV id=header><H1><A href=""/")
+            writer.Write(Server.HtmlEncode(nowurl))
+            writer.Write("""><font color=red>")
             writer.Write(companyname)
             writer.Write("</font></A></H1></DIV><div id=bodymainx>")
             If isBrowse = "1" Then

@@ -41,7 +41,7 @@ Namespace System.Data.OleDb
         End Property
 
         Public Function ExecuteReader() As OleDbDataReader
-            Return New OleDbDataReader(command.ExecuteReader())
+            Return New OleDbDataReader(command.ExecuteReader(), command)
         End Function
 
         ' "select top N ..." becomes "select ... limit N", and Jet's len( becomes length(.
@@ -56,17 +56,21 @@ Namespace System.Data.OleDb
 
     Public Class OleDbDataReader
         Private ReadOnly reader As Mono.Data.Sqlite.SqliteDataReader
+        Private ReadOnly command As Mono.Data.Sqlite.SqliteCommand
 
-        Friend Sub New(ByVal reader As Mono.Data.Sqlite.SqliteDataReader)
+        Friend Sub New(ByVal reader As Mono.Data.Sqlite.SqliteDataReader, ByVal command As Mono.Data.Sqlite.SqliteCommand)
             Me.reader = reader
+            Me.command = command
         End Sub
 
         Public Function Read() As Boolean
             Return reader.Read()
         End Function
 
+        ' SQLite keeps the file open while a command's statement lives; Jet lets it go with the reader.
         Public Sub Close()
             reader.Close()
+            command.Dispose()
         End Sub
 
         Default Public ReadOnly Property Item(ByVal name As String) As Object

@@ -30,6 +30,7 @@ Public Class ListingTests
     Sub NextPageLinkAndBack()
         Dim second As String = Page(Link(Page("hubei/wuhan/10/"), "下一页"))
         Assert.Equal({"1"}, Companies(second))
+        Assert.Contains("<H1><A href=""/hubei/wuhan/10/?f=x&amp;id=2", second)
         Assert.Equal("", Link(second, "下一页"))
         Dim first As String = Page(Link(second, "上一页"))
         Assert.Equal({"16", "15", "14", "13", "12", "11", "9", "8", "7", "6", "4", "3", "2"}, Companies(first))

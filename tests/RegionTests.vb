@@ -12,6 +12,16 @@ Public Class RegionTests
         Assert.Contains("<a href=""http://localhost/hubei/yichang/"">宜昌</a>", regions(1))
     End Sub
 
+    <Theory>
+    <InlineData("hubei/wuhan/")>
+    <InlineData("nowhere/")>
+    <InlineData("999999.html")>
+    Sub PageLeavesNoDatabaseHandleOpen(ByVal path As String)
+        Dim before As Integer = OpenFiles("db5.mdb")
+        Fetch(path)
+        Assert.Equal(before, OpenFiles("db5.mdb"))
+    End Sub
+
     <Fact>
     Sub ProvincePageListsItsCitiesOnlyAndNoNeighbours()
         Dim html As String = Page("hubei/")

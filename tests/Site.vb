@@ -1,3 +1,6 @@
+' The open-handle counts below need one request at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ' Talks HTTP to the site that tests/run started on http://localhost/, following no redirect.
 Module Site
     Private ReadOnly client As New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False}) With {.BaseAddress = New Uri("http://localhost/")}
@@ -13,5 +16,10 @@ Module Site
         Dim response As HttpResponseMessage = Fetch(path, userAgent)
         Assert.Equal(HttpStatusCode.OK, response.StatusCode)
         Return response.Content.ReadAsStringAsync().Result
+    End Function
+
+    ' How many handles on files named name the site's server (Mono's FastCGI server) holds open.
+    Function OpenFiles(ByVal name As String) As Integer
+        Return Process.GetProcessesByName("mono").Sum(Function(server) IO.Directory.GetFiles("/proc/" & server.Id & "/fd").Count(Function(fd) If(New IO.FileInfo(fd).LinkTarget, "").EndsWith(name)))
     End Function
 End Module
