@@ -11,8 +11,7 @@ Public Class CompanyTests
 
     <Fact>
     Sub CompanyPageUnderTheSitesNameReadsTheDataServiceOfThisServer()
-        Dim html As String = Fetch("16.html", host:="www.example.test").Content.ReadAsStringAsync().Result
-        Assert.Contains("<font color=red>武汉江夏生态农业有限公司</font>", html)
+        Assert.Contains("<font color=red>武汉江夏生态农业有限公司</font>", Page("16.html", host:="www.example.test"))
     End Sub
 
     <Fact>

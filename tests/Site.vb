@@ -12,8 +12,8 @@ Module Site
         Return client.Send(request)
     End Function
 
-    Function Page(ByVal path As String, Optional ByVal userAgent As String = Nothing) As String
-        Dim response As HttpResponseMessage = Fetch(path, userAgent)
+    Function Page(ByVal path As String, Optional ByVal userAgent As String = Nothing, Optional ByVal host As String = Nothing) As String
+        Dim response As HttpResponseMessage = Fetch(path, userAgent, host)
         Assert.Equal(HttpStatusCode.OK, response.StatusCode)
         Return response.Content.ReadAsStringAsync().Result
     End Function
