@@ -557,7 +557,7 @@ Public Class _404_aspx
         Dim strname0, strname1, remoteurl1, remoteurl2, remoteurl3
         Dim param0
         Dim httpUserAgent, isSpider, isBaIdu, BaIduWD
-        Dim Inspider, isBrowse
+        Dim isBrowse
         Dim legitimate
 
         strwebname = " 优库黄页网"
@@ -695,13 +695,13 @@ Public Class _404_aspx
 
         isBrowse = "1"
         httpUserAgent = Request.ServerVariables("ALL_HTTP")
-        Inspider = InStr(1, httpUserAgent, "spider", vbTextCompare)
-        isSpider = InStr(1, httpUserAgent, "baidu", vbTextCompare)
-        isBaIdu = InStr(1, httpUserAgent, "wd=a", vbTextCompare)
-        If Inspider > 0 Then
+        isSpider = InStr(1, httpUserAgent, "spider", vbTextCompare)
+        isBaIdu = InStr(1, httpUserAgent, "baidu", vbTextCompare)
+        BaIduWD = InStr(1, httpUserAgent, "wd=a", vbTextCompare)
+        If isSpider > 0 Then
             isBrowse = "0"
         End If
-        If (isBaIdu > 0) And (isSpider > 0) Then
+        If (BaIduWD > 0) And (isBaIdu > 0) Then
             isBrowse = "0"
         End If
 
