@@ -288,10 +288,8 @@ Public Class _404_aspx
             searchstring = searchstring & " order by s_pk_id desc"
         End If
         Try
-            Dim asciiEncoding As System.Text.Encoding
             sql = remoteurl & "a404.asp?tf=" & tflag & "&id=" & param2 & "&flag=" & param1 & "&b=" & Server.UrlEncode(strsql) & "&q=" & Server.UrlEncode(searchstring) & "&addurl=" & straddurl & ""
-            asciiEncoding = System.Text.Encoding.GetEncoding("GB2312")
-            strwt = asciiEncoding.GetString(wc.DownloadData(sql))
+            strwt = System.Text.Encoding.GetEncoding("GB2312").GetString(wc.DownloadData(sql))
             If Trim(strwt & "") = "baseurl" Then
                 Response.Redirect(strbaseurl & straddurl)
                 Response.End()
@@ -318,9 +316,7 @@ Public Class _404_aspx
         remoteurl2 = ""
         remoteurl3 = ""
         url = remoteurl & "avalue.asp?id=" & tid
-        Dim asciiEncoding As System.Text.Encoding
-        asciiEncoding = System.Text.Encoding.GetEncoding("GB2312")
-        val = asciiEncoding.GetString(wc.DownloadData(url))
+        val = System.Text.Encoding.GetEncoding("GB2312").GetString(wc.DownloadData(url))
         arr1 = Split(val, "<!-!-0>")
         If UBound(arr1) >= 8 Then
             c1 = Trim(arr1("0") & "")
