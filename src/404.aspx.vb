@@ -169,7 +169,7 @@ Public Class _404_aspx
         getlei = list
     End Function
     Function getlist()
-        Dim values, sql, tname
+        Dim values, url, tname
         Dim param, param1, param2
         Dim arr, t, t1, i
         Dim arr1, arr2, t2
@@ -288,8 +288,8 @@ Public Class _404_aspx
             searchstring = searchstring & " order by s_pk_id desc"
         End If
         Try
-            sql = remoteurl & "a404.asp?tf=" & tflag & "&id=" & param2 & "&flag=" & param1 & "&b=" & Server.UrlEncode(strsql) & "&q=" & Server.UrlEncode(searchstring) & "&addurl=" & straddurl & ""
-            strwt = System.Text.Encoding.GetEncoding("GB2312").GetString(wc.DownloadData(sql))
+            url = remoteurl & "a404.asp?tf=" & tflag & "&id=" & param2 & "&flag=" & param1 & "&b=" & Server.UrlEncode(strsql) & "&q=" & Server.UrlEncode(searchstring) & "&addurl=" & straddurl & ""
+            strwt = System.Text.Encoding.GetEncoding("GB2312").GetString(wc.DownloadData(url))
             If Trim(strwt & "") = "baseurl" Then
                 Response.Redirect(strbaseurl & straddurl)
                 Response.End()
@@ -300,7 +300,6 @@ Public Class _404_aspx
         End Try
 
         values = values & strwt
-        sql = straddurl
         getlist = values & "<!-0>" & strtitle
     End Function
     Function getValue(ByVal tid)
