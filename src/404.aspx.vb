@@ -303,107 +303,107 @@ Public Class _404_aspx
         getlist = values & "<!-0>" & strtitle
     End Function
     Function getValue(ByVal tid)
-        Dim remoteurl1, remoteurl2, remoteurl3
-        Dim strprov, strcity, strxian, url, districts
+        Dim provurl, cityurl, xianurl
+        Dim regionurl, strcity, strxian, url, districts
         Dim addstrid, navbar, navbar1, navbar2
-        Dim val, valkong, namekong, c1, c2, c3, c4, c5, c6, arrpre, arr, t
-        Dim d1, arr1, area
+        Dim val, valkong, namekong, provname, cityname, xianname, f1, f2, f3, strwhere, arr, t
+        Dim f4, arr1, area
         Dim companyname, companyshortname
         Dim tname, strsql, rs
 
-        remoteurl1 = ""
-        remoteurl2 = ""
-        remoteurl3 = ""
+        provurl = ""
+        cityurl = ""
+        xianurl = ""
         url = remoteurl & "avalue.asp?id=" & tid
         val = System.Text.Encoding.GetEncoding("GB2312").GetString(wc.DownloadData(url))
         arr1 = Split(val, "<!-!-0>")
         If UBound(arr1) >= 8 Then
-            c1 = Trim(arr1("0") & "")
-            c2 = Trim(arr1("1") & "")
-            c3 = Trim(arr1("2") & "")
-            c4 = Trim(arr1("3") & "")
-            c5 = Trim(arr1("4") & "")
-            c6 = Trim(arr1("5") & "")
-            d1 = Trim(arr1("6") & "")
-            area = Trim(arr1("7") & "")
-            valkong = Trim(arr1("8") & "")
+            provname = Trim(arr1(0) & "")
+            cityname = Trim(arr1(1) & "")
+            xianname = Trim(arr1(2) & "")
+            f1 = Trim(arr1(3) & "")
+            f2 = Trim(arr1(4) & "")
+            f3 = Trim(arr1(5) & "")
+            f4 = Trim(arr1(6) & "")
+            area = Trim(arr1(7) & "")
+            valkong = Trim(arr1(8) & "")
             companyname = area
             arr = Split(area, " ")
             area = arr(0)
-            If c1 <> "" And area <> "" Then
-                strsql = "select * from dt_city where s_file_name='" & Replace(c1, "'", "''") & "'"
+            If provname <> "" And area <> "" Then
+                strsql = "select * from dt_city where s_file_name='" & Replace(provname, "'", "''") & "'"
                 comm = New OleDbCommand(strsql, conn)
                 rs = comm.ExecuteReader
                 If rs.read Then
-                    remoteurl1 = rs("s_url")
+                    provurl = rs("s_url")
                 End If
                 rs.close()
-                If c2 <> "" And remoteurl1 <> "" Then
-                    strsql = "select * from dt_city where s_file_name='" & Replace(c2, "'", "''") & "' and s_url like '" & Replace(remoteurl1, "'", "''") & "%'"
+                If cityname <> "" And provurl <> "" Then
+                    strsql = "select * from dt_city where s_file_name='" & Replace(cityname, "'", "''") & "' and s_url like '" & Replace(provurl, "'", "''") & "%'"
                     comm = New OleDbCommand(strsql, conn)
                     rs = comm.ExecuteReader
                     If rs.read Then
-                        remoteurl2 = rs("s_url")
+                        cityurl = rs("s_url")
                     End If
                     rs.close()
-                    If c3 <> "" Then
-                        strsql = "select * from dt_city where s_file_name='" & Replace(c3, "'", "''") & "' and s_url like '" & Replace(remoteurl2, "'", "''") & "%'"
+                    If xianname <> "" Then
+                        strsql = "select * from dt_city where s_file_name='" & Replace(xianname, "'", "''") & "' and s_url like '" & Replace(cityurl, "'", "''") & "%'"
                         comm = New OleDbCommand(strsql, conn)
                         rs = comm.ExecuteReader
                         If rs.read Then
-                            remoteurl3 = rs("s_url")
+                            xianurl = rs("s_url")
                         End If
                         rs.close()
                     End If
                 End If
-                strprov = remoteurl1
-                c1 = handcity(c1)
-                c2 = handcity(c2)
-                c3 = handcity(c3)
+                regionurl = provurl
+                provname = handcity(provname)
+                cityname = handcity(cityname)
+                xianname = handcity(xianname)
 
                 navbar = "<a href=" & strbaseurl & ">优库黄页网</a>" & "->"
-                navbar = navbar & "<a href=" & strbaseurl & remoteurl1 & ">" & c1 & "</a>"
-                If remoteurl2 <> "" Then
-                    navbar = navbar & "->" & "<a href=" & strbaseurl & remoteurl2 & ">" & c2 & "</a>"
-                    strprov = remoteurl2
-                    If remoteurl3 <> "" Then
-                        navbar = navbar & "->" & "<a href=" & strbaseurl & remoteurl3 & ">" & c3 & "</a>"
-                        strprov = remoteurl3
+                navbar = navbar & "<a href=" & strbaseurl & provurl & ">" & provname & "</a>"
+                If cityurl <> "" Then
+                    navbar = navbar & "->" & "<a href=" & strbaseurl & cityurl & ">" & cityname & "</a>"
+                    regionurl = cityurl
+                    If xianurl <> "" Then
+                        navbar = navbar & "->" & "<a href=" & strbaseurl & xianurl & ">" & xianname & "</a>"
+                        regionurl = xianurl
                     End If
                 End If
 
                 tname = ""
-                If c4 <> "" Then
-                    tname = c4
+                If f1 <> "" Then
+                    tname = f1
                 End If
-                If c5 <> "" Then
-                    tname = c5
+                If f2 <> "" Then
+                    tname = f2
                 End If
-                If c6 <> "" Then
-                    tname = c6
+                If f3 <> "" Then
+                    tname = f3
                 End If
-                If d1 <> "" Then
-                    tname = d1
+                If f4 <> "" Then
+                    tname = f4
                 End If
-                arrpre = ""
+                strwhere = ""
                 Select Case Len(tname)
                     Case 2
-                        arrpre = "where numb ='" & Replace(Left(tname, 2), "'", "''") & "'"
+                        strwhere = "where numb ='" & Replace(Left(tname, 2), "'", "''") & "'"
                     Case 4
-                        arrpre = "where numb ='" & Replace(Left(tname, 2), "'", "''") & "' or numb ='" & Replace(Left(tname, 4), "'", "''") & "'"
+                        strwhere = "where numb ='" & Replace(Left(tname, 2), "'", "''") & "' or numb ='" & Replace(Left(tname, 4), "'", "''") & "'"
                     Case 6
-                        arrpre = "where numb ='" & Replace(Left(tname, 2), "'", "''") & "' or numb ='" & Replace(Left(tname, 4), "'", "''") & "' or numb ='" & Replace(Left(tname, 6), "'", "''") & "'"
+                        strwhere = "where numb ='" & Replace(Left(tname, 2), "'", "''") & "' or numb ='" & Replace(Left(tname, 4), "'", "''") & "' or numb ='" & Replace(Left(tname, 6), "'", "''") & "'"
                     Case 8
-                        arrpre = "where numb ='" & Replace(Left(tname, 2), "'", "''") & "' or numb ='" & Replace(Left(tname, 4), "'", "''") & "' or numb ='" & Replace(Left(tname, 6), "'", "''") & "' or numb ='" & Replace(Left(tname, 8), "'", "''") & "'"
+                        strwhere = "where numb ='" & Replace(Left(tname, 2), "'", "''") & "' or numb ='" & Replace(Left(tname, 4), "'", "''") & "' or numb ='" & Replace(Left(tname, 6), "'", "''") & "' or numb ='" & Replace(Left(tname, 8), "'", "''") & "'"
                 End Select
 
-                strsql = "select * from newfenlei  " & arrpre & " order by len(numb) asc"
+                strsql = "select * from newfenlei  " & strwhere & " order by len(numb) asc"
                 comm = New OleDbCommand(strsql, conn)
                 rs = comm.ExecuteReader
                 t = 0
                 While rs.read
                     If t = 0 Then
-                        navbar = navbar & "->" & "<a href=" & strbaseurl & strprov & rs("numb") & "/" & ">" & rs("tname") & "</a>"
+                        navbar = navbar & "->" & "<a href=" & strbaseurl & regionurl & rs("numb") & "/" & ">" & rs("tname") & "</a>"
                     End If
                     t = t + 1
                 End While
