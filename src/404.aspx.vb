@@ -433,16 +433,16 @@ Public Class _404_aspx
         End If
 
     End Function
-    Function getnavbar(ByVal str1, ByVal flag)
-        Dim arr, t, fn, navbar, tname, navbar1, navbar2, hf
+    Function getnavbar(ByVal strpath, ByVal flag)
+        Dim arr, t, fn, navbar, tname, navbar1, navbar2
         Dim navbar3, navbar3p, rs3, rs3p
         Dim shmp, shmp1, shmp2, shmp3
         Dim spn, arr2(), arr1, strname
         Dim strsql
-        If Right(str1, 1) = "/" Then
-            str1 = Left(str1, Len(str1) - 1)
+        If Right(strpath, 1) = "/" Then
+            strpath = Left(strpath, Len(strpath) - 1)
         End If
-        arr1 = Split(str1, "/")
+        arr1 = Split(strpath, "/")
         fn = ""
         navbar = ""
         navbar1 = ""
@@ -457,8 +457,7 @@ Public Class _404_aspx
                 rs3 = comm.ExecuteReader
                 If rs3.read Then
                     rs3p = Trim(rs3("s_file_name") & "")
-                    hf = rs3p
-                    navbar = navbar & "<a href=" & strbaseurl & fn & ">" & handcity(hf) & "</a>->"
+                    navbar = navbar & "<a href=" & strbaseurl & fn & ">" & handcity(rs3p) & "</a>->"
                     Select Case t
                         Case 0
                             navbar1 = rs3p
@@ -479,18 +478,17 @@ Public Class _404_aspx
             getnavbar = navbar & "<-->" & navbar1 & "<-->" & navbar2 & "<-->" & navbar3
         End If
     End Function
-    Function getnavfenbar(ByVal str1, ByVal str2)
-        Dim navbar, t, tid, rs2, nbr, nbrnew, fontcolor, flag, fla, strbt
+    Function getnavfenbar(ByVal strcity, ByVal tid)
+        Dim navbar, t, rs2, nbr, nbrnew, strtitle, flag, fla, strbt
         Dim tname, strsql
 
-        tid = str2
         strbt = ""
         If tid = "" Then
             getnavfenbar = "<!-0>"
         Else
             nbr = ""
             flag = 0
-            Select Case Len(str2)
+            Select Case Len(tid)
                 Case 8
                     flag = 3
                 Case 4
@@ -500,7 +498,7 @@ Public Class _404_aspx
                 Case Else
                     flag = 0
             End Select
-            fontcolor = ""
+            strtitle = ""
             For t = 0 To flag
                 fla = t * 2
                 nbr = nbr & Mid(tid, 1 + fla, 2)
@@ -511,14 +509,14 @@ Public Class _404_aspx
                     tname = rs2("tname")
                     If t = flag Then
                         strbt = strbt & "" & tname & ""
-                        fontcolor = tname
+                        strtitle = tname
                     Else
-                        strbt = strbt & "<a href=" & strbaseurl & str1 & nbr & ">" & tname & "</a>->"
+                        strbt = strbt & "<a href=" & strbaseurl & strcity & nbr & ">" & tname & "</a>->"
                     End If
                 End If
                 rs2.close()
             Next t
-            getnavfenbar = strbt & "<!-0>" & fontcolor
+            getnavfenbar = strbt & "<!-0>" & strtitle
         End If
     End Function
     Function handcity(ByVal strname)
