@@ -23,49 +23,49 @@ Public Class _404_aspx
         conn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Server.MapPath(dbname) & ";Persist Security Info=true")
         conn.Open()
     End Sub
-    Function getlei(ByVal strctiypin, ByVal flag)
-        Dim strctiypinnew, i, strdaohang, strzhuzi, j, fen, c
+    Function getlei(ByVal strcitypin, ByVal flag)
+        Dim strcitypinnew, i, strdaohang, strzhuzi, j, c
         Dim arr, farr, arr1, moreurl, moreurl1, arr2
-        Dim strbutton, strbutton1, strspan, tname, pp
+        Dim strbutton, strbutton1, strspan, tname, cityurl
         Dim list
         Dim k, t, strsql, m, rn
         Dim SearchString() As String
         Dim strline
-        Dim numb, strtmp, str, arrw
+        Dim numb, strtmp, cityname, arrw
 
-        farr = Split(strctiypin, "/")
-        strctiypinnew = ""
+        farr = Split(strcitypin, "/")
+        strcitypinnew = ""
         For t = 0 To UBound(farr)
             strtmp = Trim(farr(t) & "")
             If strtmp <> "" And Not IsNumeric(strtmp) Then
-                If strctiypinnew = "" Then
-                    strctiypinnew = strtmp & "/"
+                If strcitypinnew = "" Then
+                    strcitypinnew = strtmp & "/"
                 Else
-                    strctiypinnew = strctiypinnew & strtmp & "/"
+                    strcitypinnew = strcitypinnew & strtmp & "/"
                 End If
             End If
         Next t
-        farr = Split(strctiypinnew, "/")
+        farr = Split(strcitypinnew, "/")
         If UBound(farr) > 1 Then
             For t = 0 To UBound(farr) - 2
                 strzhuzi = strzhuzi & farr(t) & "/"
             Next t
         End If
-        arr = Split(strctiypin, "/")
+        arr = Split(strcitypin, "/")
 
-        strctiypinnew = ""
-        strctiypin = ""
+        strcitypinnew = ""
+        strcitypin = ""
         For i = 0 To UBound(arr)
             strtmp = Trim(arr(i) & "")
             If strtmp <> "" Then
                 If Not IsNumeric(strtmp) Then
-                    strctiypin = strctiypin & strtmp & "/"
+                    strcitypin = strcitypin & strtmp & "/"
                 End If
             End If
         Next i
 
-        strsql = "select top 30 * from dt_city where s_url like '" & Replace(strctiypin, "'", "''") & "%' or s_url like '" & Replace(strctiypin, "'", "''") & "' order by s_pk_id asc"
-        str = ""
+        strsql = "select top 30 * from dt_city where s_url like '" & Replace(strcitypin, "'", "''") & "%' or s_url like '" & Replace(strcitypin, "'", "''") & "' order by s_pk_id asc"
+        cityname = ""
 
         comm = New OleDbCommand(strsql, conn)
         rs = comm.ExecuteReader
@@ -75,13 +75,13 @@ Public Class _404_aspx
             rn = Trim(rs("s_file_name") & "")
             rn = handcity(rn)
             If t > 0 Then
-                pp = Trim(rs("s_url") & "")
-                arr2 = Split(pp, "/")
+                cityurl = Trim(rs("s_url") & "")
+                arr2 = Split(cityurl, "/")
                 If UBound(farr) + 1 >= UBound(arr2) Then
-                    strline = strline & "<a href=""" & strbaseurl & pp & """>" & rn & "</a><br>"
+                    strline = strline & "<a href=""" & strbaseurl & cityurl & """>" & rn & "</a><br>"
                 End If
             Else
-                str = rn
+                cityname = rn
             End If
             t = t + 1
         End While
@@ -101,15 +101,15 @@ Public Class _404_aspx
             While rs.Read
                 rn = Trim(rs("s_file_name") & "")
                 rn = handcity(rn)
-                pp = Trim(rs("s_url") & "")
+                cityurl = Trim(rs("s_url") & "")
                 If t > 0 Then
-                    strline = strline & "<a href=""" & strbaseurl & pp & """>" & rn & "</a><br>"
+                    strline = strline & "<a href=""" & strbaseurl & cityurl & """>" & rn & "</a><br>"
                 End If
                 t = t + 1
             End While
             rs.Close()
         End If
-        strbutton = getnavbar(strctiypin, 1)
+        strbutton = getnavbar(strcitypin, 1)
         farr = Split(strbutton, "<-->")
         If UBound(farr) >= 3 Then
             strbutton = farr(0)
@@ -130,14 +130,13 @@ Public Class _404_aspx
             End If
         End If
 
-        list = "<a href=" & strbaseurl & ">优库黄页网</a>" & "->" & strbutton & str
+        list = "<a href=" & strbaseurl & ">优库黄页网</a>" & "->" & strbutton & cityname
 
-        If str = "市辖区" Or str = "直辖市" Or str = "省辖市" Then
-            str = handcity(tname) & str
+        If cityname = "市辖区" Or cityname = "直辖市" Or cityname = "省辖市" Then
+            cityname = handcity(tname) & cityname
         End If
         If flag = "0" Then
-            fen = str
-            list = list & "<br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "10/>" & fen & "农、林、牧、渔业</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "11/>" & fen & "采矿业</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "12/>" & fen & "制造业</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "13/>" & fen & "电力、燃气及水的生产和供应业</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "14/>" & fen & "建筑业</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "15/>" & fen & "交通运输、仓储和邮政业</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "16/>" & fen & "信息传输、计算机服务和软件业</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "17/>" & fen & "批发和零售业</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "18/>" & fen & "住宿和餐饮业</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "19/>" & fen & "金融业</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "20/>" & fen & "房地产业</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "21/>" & fen & "租赁和商务服务业</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "22/>" & fen & "科学研究、技术服务和地质勘查业</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "23/>" & fen & "水利、环境和公共设施管理业</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "24/>" & fen & "居民服务和其他服务业</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "25/>" & fen & "<!--一-->教育</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "26/>" & fen & "卫生、社会保障和社会福利业</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "27/>" & fen & "文化、体育和娱乐业</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "28/>" & fen & "公共管理和社会组织</a><br>" & "&nbsp;&nbsp;<a href=/" & strctiypin & "29/>" & fen & "国际组织</a>"
+            list = list & "<br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "10/>" & cityname & "农、林、牧、渔业</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "11/>" & cityname & "采矿业</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "12/>" & cityname & "制造业</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "13/>" & cityname & "电力、燃气及水的生产和供应业</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "14/>" & cityname & "建筑业</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "15/>" & cityname & "交通运输、仓储和邮政业</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "16/>" & cityname & "信息传输、计算机服务和软件业</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "17/>" & cityname & "批发和零售业</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "18/>" & cityname & "住宿和餐饮业</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "19/>" & cityname & "金融业</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "20/>" & cityname & "房地产业</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "21/>" & cityname & "租赁和商务服务业</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "22/>" & cityname & "科学研究、技术服务和地质勘查业</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "23/>" & cityname & "水利、环境和公共设施管理业</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "24/>" & cityname & "居民服务和其他服务业</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "25/>" & cityname & "<!--一-->教育</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "26/>" & cityname & "卫生、社会保障和社会福利业</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "27/>" & cityname & "文化、体育和娱乐业</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "28/>" & cityname & "公共管理和社会组织</a><br>" & "&nbsp;&nbsp;<a href=/" & strcitypin & "29/>" & cityname & "国际组织</a>"
         End If
         If flag = "22" Then
             strsql = "select * from newfenlei where len(numb)<=2  order by numb asc"
@@ -162,10 +161,10 @@ Public Class _404_aspx
                     Case 8
                         moreurl = "&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;"
                 End Select
-                list = list & moreurl1 & "" & moreurl & "<a href=""" & strbaseurl & strctiypin & numb & "/"">" & str & Trim(rs("tname") & "") & "</a>"
+                list = list & moreurl1 & "" & moreurl & "<a href=""" & strbaseurl & strcitypin & numb & "/"">" & cityname & Trim(rs("tname") & "") & "</a>"
             End While
         End If
-        list = list & "<!-0>" & str & "<!-0>" & strline
+        list = list & "<!-0>" & cityname & "<!-0>" & strline
         getlei = list
     End Function
     Function getlist()
