@@ -545,7 +545,7 @@ Public Class _404_aspx
         Dim ishave, haveopencity, nowurl, strsgd, localfalse, nowurl1, paramall, yesurl
         Dim DictTest, tempId, strName, strNameShort, strNameSecond, iccRegInfo, haveqiyeinfo
         Dim companyname
-        Dim strOld, strFile1Name, strFile1Name1, abc, strabc
+        Dim strOld, strFile1Name, strFile1Name1, abc, idprefix
         Dim strname0, strname1, remoteurl1, remoteurl2, remoteurl3
         Dim param0
         Dim httpUserAgent, isSpider, isBaIdu, BaIduWD
@@ -604,8 +604,8 @@ Public Class _404_aspx
 
                 legitimate = "0"
                 If (IsNumeric(param0) And (Right(straddurl, 5) = ".html")) Then
-                    strabc = Left(param0, 3)
-                    Select Case strabc
+                    idprefix = Left(param0, 3)
+                    Select Case idprefix
                         Case "121", "128", "141", "130", "119", "131", "129", "111", "139", "117"
                             remoteurl = remoteurl1
                         Case "135", "143", "120", "124", "127", "113", "112", "115", "136"
